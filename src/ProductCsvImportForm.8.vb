@@ -884,7 +884,7 @@ Partial Public Class ProductCsvImportForm
                     Case 1008
                         ' Format "0" drops leading zeros, so code 12 shows as 12.
                         txtSiire.Text = Format(.mlngOutCD, "0")
-                        lblSIIRE.Text = fobjMASTER_GET.mstrOutNM
+                        lblSiireNM.Text = fobjMASTER_GET.mstrOutNM
                 End Select
 
             ElseIf intTag = 0 Then
