@@ -22,6 +22,7 @@ Namespace Oracle.DataAccess.Client
     Public Class OracleConnection
         Implements IDisposable
         Friend mcnnSqlite As SqliteConnection
+        Friend mtrnOracle As OracleTransaction                 '今のトランザクション (コマンドはこの中で動く)
 
         Shared Sub New()
             SqliteFunction.RegisterFunction(GetType(OracleNvl))
@@ -59,7 +60,8 @@ Namespace Oracle.DataAccess.Client
         End Sub
 
         Public Function BeginTransaction() As OracleTransaction
-            Return New OracleTransaction(mcnnSqlite.BeginTransaction())
+            mtrnOracle = New OracleTransaction(Me, mcnnSqlite.BeginTransaction())
+            Return mtrnOracle
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -69,17 +71,21 @@ Namespace Oracle.DataAccess.Client
 
     Public Class OracleTransaction
         Friend mtrnSqlite As SqliteTransaction
+        Private mcnnMate As OracleConnection
 
-        Friend Sub New(ByVal trn As SqliteTransaction)
+        Friend Sub New(ByVal cnn As OracleConnection, ByVal trn As SqliteTransaction)
+            mcnnMate = cnn
             mtrnSqlite = trn
         End Sub
 
         Public Sub Commit()
             mtrnSqlite.Commit()
+            mcnnMate.mtrnOracle = Nothing
         End Sub
 
         Public Sub Rollback()
             mtrnSqlite.Rollback()
+            mcnnMate.mtrnOracle = Nothing
         End Sub
     End Class
 
@@ -100,7 +106,6 @@ Namespace Oracle.DataAccess.Client
         Implements IDisposable
         Private mcmdSqlite As New SqliteCommand()
         Private mcnnMate As OracleConnection
-        Private mtrnOracle As OracleTransaction
         Public ReadOnly Parameters As New OracleParameterCollection
 
         Public Sub New()
@@ -141,26 +146,30 @@ Namespace Oracle.DataAccess.Client
             End Set
         End Property
 
+        ''' <summary>ODP.NET と同じく、接続の今のトランザクションを返す (設定しても変わらない)</summary>
         Public Property Transaction As OracleTransaction
             Get
-                Return mtrnOracle
+                Return If(mcnnMate Is Nothing, Nothing, mcnnMate.mtrnOracle)
             End Get
             Set(ByVal value As OracleTransaction)
-                mtrnOracle = value
-                mcmdSqlite.Transaction = If(value Is Nothing, Nothing, value.mtrnSqlite)
             End Set
         End Property
 
+        Private Function pfcCommand() As SqliteCommand
+            mcmdSqlite.Transaction = If(Transaction Is Nothing, Nothing, Transaction.mtrnSqlite)
+            Return mcmdSqlite
+        End Function
+
         Public Function ExecuteReader() As OracleDataReader
-            Return New OracleDataReader(mcmdSqlite.ExecuteReader())
+            Return New OracleDataReader(pfcCommand().ExecuteReader())
         End Function
 
         Public Function ExecuteNonQuery() As Integer
-            Return mcmdSqlite.ExecuteNonQuery()
+            Return pfcCommand().ExecuteNonQuery()
         End Function
 
         Public Function ExecuteScalar() As Object
-            Return mcmdSqlite.ExecuteScalar()
+            Return pfcCommand().ExecuteScalar()
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose

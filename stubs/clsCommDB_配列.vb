@@ -10,7 +10,7 @@ Namespace clsCommDB
 
     Public Class cls配列基底
         Inherits clsマスター
-        Public mtrnOracle As OracleTransaction
+        Public mtrnOracle As OracleTransaction                          'コマンドは接続の今のトランザクションで動く
         Public gintKAISYA As Integer                                   '会社
         Public gintTENPO As Integer                                    '店舗
         Public gintTNMTNO As Integer                                   '端末NO
@@ -23,7 +23,6 @@ Namespace clsCommDB
             Try
                 For intI As Integer = 0 To intMax - 1
                     Using cmd As New OracleCommand(strSQL, mcnnMate)
-                        cmd.Transaction = mtrnOracle
                         For Each kvp As KeyValuePair(Of String, Object) In fncRow(intI)
                             cmd.Parameters.Add(":" & kvp.Key, kvp.Value)
                         Next
@@ -41,7 +40,6 @@ Namespace clsCommDB
         Protected Function pfc端末読込(ByVal strSQL As String, ByVal dtbTable As DataTable) As Boolean
             Try
                 Using cmd As New OracleCommand(strSQL, mcnnMate)
-                    cmd.Transaction = mtrnOracle
                     cmd.Parameters.Add(":KAISYA", gintKAISYA)
                     cmd.Parameters.Add(":TENPO", gintTENPO)
                     cmd.Parameters.Add(":TNMTNO", gintTNMTNO)

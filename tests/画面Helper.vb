@@ -72,7 +72,7 @@ Public Module 画面Helper
     End Function
 
     Public Sub psb画面終了(ByVal frm As Form)
-        frm.Close()
+        If Not frm.IsDisposed Then frm.Close()
         Application.DoEvents()
         mtmr.Stop()
     End Sub
@@ -159,6 +159,11 @@ Public Module 画面Helper
                    frm.Controls.OfType(Of Button).First.PerformClick()
                    Return True
                End Function
+    End Function
+
+    '設定ファイルの項目
+    Public Function Fnc設定(ByVal strName As String) As String
+        Return XDocument.Load(gstr設定File).Root.Element(strName).Value
     End Function
 
     Public Function Fncメッセージ(ByVal frm As Form) As String
