@@ -12,17 +12,29 @@ Namespace clsCommDB
         Public mcnnMate As OracleConnection
         Public mobjcommDB As cls共通DB
 
-        '会社を条件に SQL を実行し、読んだ行を返す (最初の行が無い場合 Nothing)
+        'SQL を :名前 の値で実行し、dtbTable へ読む (エラーはログに出して False)
+        Protected Function pfcTable読込(ByVal strSQL As String, ByVal dtbTable As DataTable, ByVal ParamArray objParam() As Object) As Boolean
+            Try
+                Using cmd As New OracleCommand(strSQL, mcnnMate)
+                    For intI As Integer = 0 To objParam.Length - 1 Step 2
+                        cmd.Parameters.Add(CStr(objParam(intI)), objParam(intI + 1))
+                    Next
+                    Using drd As OracleDataReader = cmd.ExecuteReader()
+                        dtbTable.Clear()
+                        dtbTable.Load(drd, LoadOption.OverwriteChanges)
+                    End Using
+                End Using
+                Return True
+            Catch ex As Exception
+                mobjcommDB.psbログ出力ERR("", strSQL, ex)
+                Return False
+            End Try
+        End Function
+
+        '読んだ最初の行 (無い場合 Nothing)
         Protected Function pfc1行読込(ByVal strSQL As String, ByVal ParamArray objParam() As Object) As DataRow
             Dim dtbWork As New DataTable
-            Using cmd As New OracleCommand(strSQL, mcnnMate)
-                For intI As Integer = 0 To objParam.Length - 1 Step 2
-                    cmd.Parameters.Add(CStr(objParam(intI)), objParam(intI + 1))
-                Next
-                Using drd As OracleDataReader = cmd.ExecuteReader()
-                    dtbWork.Load(drd)
-                End Using
-            End Using
+            pfcTable読込(strSQL, dtbWork, objParam)
             If dtbWork.Rows.Count = 0 Then Return Nothing
             Return dtbWork.Rows(0)
         End Function
@@ -41,19 +53,7 @@ Namespace clsCommDB
         End Sub
 
         Public Function fncSQL_DataTable_Index_Get(ByVal dtbTable As DataTable) As Boolean
-            Try
-                Using cmd As New OracleCommand("SELECT " & mstrColumns & " FROM " & mstrTable & " WHERE KAISYA = :KAISYA", mcnnMate)
-                    cmd.Parameters.Add(":KAISYA", mintKAISYA)
-                    Using drd As OracleDataReader = cmd.ExecuteReader()
-                        dtbTable.Clear()
-                        dtbTable.Load(drd, LoadOption.OverwriteChanges)
-                    End Using
-                End Using
-                Return True
-            Catch ex As Exception
-                mobjcommDB.psbログ出力ERR("", mstrTable, ex)
-                Return False
-            End Try
+            Return pfcTable読込("SELECT " & mstrColumns & " FROM " & mstrTable & " WHERE KAISYA = :KAISYA", dtbTable, ":KAISYA", mintKAISYA)
         End Function
     End Class
 

@@ -38,20 +38,7 @@ Namespace clsCommDB
 
         '会社・店舗・端末を条件に読み、dtbTable へ入れる
         Protected Function pfc端末読込(ByVal strSQL As String, ByVal dtbTable As DataTable) As Boolean
-            Try
-                Using cmd As New OracleCommand(strSQL, mcnnMate)
-                    cmd.Parameters.Add(":KAISYA", gintKAISYA)
-                    cmd.Parameters.Add(":TENPO", gintTENPO)
-                    cmd.Parameters.Add(":TNMTNO", gintTNMTNO)
-                    Using drd As OracleDataReader = cmd.ExecuteReader()
-                        dtbTable.Load(drd, LoadOption.OverwriteChanges)
-                    End Using
-                End Using
-                Return True
-            Catch ex As Exception
-                mobjcommDB.psbログ出力ERR("", strSQL, ex)
-                Return False
-            End Try
+            Return pfcTable読込(strSQL, dtbTable, ":KAISYA", gintKAISYA, ":TENPO", gintTENPO, ":TNMTNO", gintTNMTNO)
         End Function
 
         Protected Shared Function pfcInsert文(ByVal strTable As String, ByVal dicRow As Dictionary(Of String, Object)) As String
