@@ -238,6 +238,7 @@ Partial Public Class ProductCsvImportForm
                 ' and it is set before the dialog opens.
                 gintPrintType = 1 '一覧表
                 objRpt.ShowDialog()
+                objRpt.Dispose()
                 objRpt = Nothing
             Case 6 'ｴﾗｰ印字
                 objRpt = New mFrmRptPrint
@@ -251,6 +252,7 @@ Partial Public Class ProductCsvImportForm
 
                 CntFP.Refresh() 'ボタンが押下されたとき、ボタンの移動が遅れるとことがあるため
                 objRpt.ShowDialog()
+                objRpt.Dispose()
                 objRpt = Nothing
                 With gobjCommDB
                     If .FncGET_MSG(25, 25) = True Then
@@ -272,6 +274,7 @@ Partial Public Class ProductCsvImportForm
                 If intRTN = 0 Then
                     gintPrintType = 3 'OBJ_PDF設定必要
                     objRpt.ShowDialog()
+                    objRpt.Dispose()
                     objRpt = Nothing
                 End If
             Case 8 'ｴﾗｰＣＳＶ
@@ -280,6 +283,7 @@ Partial Public Class ProductCsvImportForm
                 Dim objForm As New FrmH1280QFB_変更 'フォームインスタンス
                 objForm.gblnRead_only = True '定義確認時はこのフラグON
                 objForm.ShowDialog()
+                objForm.Dispose()
                 objForm = Nothing
                 CntFP.cntsubFP_Disp(1)
             ' On a successful pick only F1, F3 and F10 stay enabled, so the file must be read
@@ -368,6 +372,7 @@ Partial Public Class ProductCsvImportForm
             Case 17 '設定
                 Dim objForm As New FrmH1280QFB_設定 'フォームインスタンス
                 objForm.ShowDialog()
+                objForm.Dispose()
                 objForm = Nothing
                 CntFP.cntsubFP_Disp(1)
             Case 21 '定義変更
@@ -496,6 +501,7 @@ Partial Public Class ProductCsvImportForm
                 If objForm.gblnSetFlag = True Then
                     Call sub画面初期化()
                 End If
+                objForm.Dispose()
                 objForm = Nothing
                 CntFP.cntsubFP_Disp(1)
         End Select
@@ -575,6 +581,7 @@ Partial Public Class ProductCsvImportForm
         ElseIf intTag = 0 Then
             Call subFkey_Function()
         End If
+        hCmn.Dispose()
         hCmn = Nothing
         Exit Sub
     End Sub

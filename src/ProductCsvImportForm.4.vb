@@ -240,7 +240,7 @@ errRtn:
         Dim blnRet As Boolean = True
 
         If gudt項目Data(3).intSyohnAuto = 1 Then
-            Call FncCSV検索処理_Go()
+            blnRet = FncCSV検索処理_Go()
         Else
 
             ' Without auto numbering, the product code must be mapped to a column; 0 means it is
@@ -418,81 +418,84 @@ errRtn:
 
         Dim objCSV As New IO.StreamReader(strFile, Encoding.Default)
 
-        blnRtn = True
+        Try
+            blnRtn = True
 
-        gintOK_Co = 0
-        gintNG_Co = 0
+            gintOK_Co = 0
+            gintNG_Co = 0
 
-        intCo = 0
-        intline = 0
-        ReDim gudtSYOHN(0)
-        ' Index 0 stays unused. Data rows go to 1 through gstrCSV_File_Co, the count from
-        ' FncCSV_File_Cheak, so this must run after that check on the same file.
-        ReDim gudtSYOHN(gstrCSV_File_Co)
+            intCo = 0
+            intline = 0
+            ReDim gudtSYOHN(0)
+            ' Index 0 stays unused. Data rows go to 1 through gstrCSV_File_Co, the count from
+            ' FncCSV_File_Cheak, so this must run after that check on the same file.
+            ReDim gudtSYOHN(gstrCSV_File_Co)
 
-        ' lblRead_Co must hold a plain integer; CInt throws on empty or non-numeric text.
-        CntFP.mcntFPintPbar(0) = CInt(Trim(lblRead_Co.Text))
-        CntFP.mcntFPintPbar(1) = 0
-        CntFP.cntsubFP_Disp(6)
-
-        Do While objCSV.Peek <> -1
-
-            strLine = objCSV.ReadLine
-            strItems = Strings.Split(strLine, ",")
-
-            intline = intline + 1
-            '1行目
-            If intline = 1 Then
-                '1行目がデーターの場合
-                If gint1LineFlag > 0 Or gint2LineFlag > 0 Then
-                Else
-                    ' intCo is the data row number and the gudtSYOHN index; header lines take no
-                    ' index.
-                    intCo = intCo + 1
-                    If FncCSV_Data_処理(strLine, intCo) = False Then
-                        blnRtn = False
-                        Exit Do
-                    End If
-                End If
-            End If
-            '2行目
-            If intline = 2 Then
-                '2行目がデーターの場合
-                If gint1LineFlag > 0 And gint2LineFlag > 0 Then
-                Else
-                    intCo = intCo + 1
-                    If FncCSV_Data_処理(strLine, intCo) = False Then
-                        blnRtn = False
-                        Exit Do
-                    End If
-                End If
-            End If
-            '3行目以降
-            If intline > 2 Then
-                intCo = intCo + 1
-                If FncCSV_Data_処理(strLine, intCo) = False Then
-                    blnRtn = False
-                    Exit Do
-                End If
-            End If
-
-            ' The counts are repainted every 100 file lines because the loop runs on the UI thread
-            ' without yielding. Header lines count toward the 100.
-            If intline Mod 100 = 0 Then
-                OkCountLabel.Text = Format(gintOK_Co, "#,##0")
-                NgCountLabel.Text = Format(gintNG_Co, "#,##0")
-
-                OkCountLabel.Refresh()
-                NgCountLabel.Refresh()
-
-            End If
-
-            CntFP.mcntFPintPbar(1) = intCo
+            ' lblRead_Co must hold a plain integer; CInt throws on empty or non-numeric text.
+            CntFP.mcntFPintPbar(0) = CInt(Trim(lblRead_Co.Text))
+            CntFP.mcntFPintPbar(1) = 0
             CntFP.cntsubFP_Disp(6)
 
-        Loop
+            Do While objCSV.Peek <> -1
 
-        objCSV.Close()
+                strLine = objCSV.ReadLine
+                strItems = Strings.Split(strLine, ",")
+
+                intline = intline + 1
+                '1行目
+                If intline = 1 Then
+                    '1行目がデーターの場合
+                    If gint1LineFlag > 0 Or gint2LineFlag > 0 Then
+                    Else
+                        ' intCo is the data row number and the gudtSYOHN index; header lines take no
+                        ' index.
+                        intCo = intCo + 1
+                        If FncCSV_Data_処理(strLine, intCo) = False Then
+                            blnRtn = False
+                            Exit Do
+                        End If
+                    End If
+                End If
+                '2行目
+                If intline = 2 Then
+                    '2行目がデーターの場合
+                    If gint1LineFlag > 0 And gint2LineFlag > 0 Then
+                    Else
+                        intCo = intCo + 1
+                        If FncCSV_Data_処理(strLine, intCo) = False Then
+                            blnRtn = False
+                            Exit Do
+                        End If
+                    End If
+                End If
+                '3行目以降
+                If intline > 2 Then
+                    intCo = intCo + 1
+                    If FncCSV_Data_処理(strLine, intCo) = False Then
+                        blnRtn = False
+                        Exit Do
+                    End If
+                End If
+
+                ' The counts are repainted every 100 file lines because the loop runs on the UI thread
+                ' without yielding. Header lines count toward the 100.
+                If intline Mod 100 = 0 Then
+                    OkCountLabel.Text = Format(gintOK_Co, "#,##0")
+                    NgCountLabel.Text = Format(gintNG_Co, "#,##0")
+
+                    OkCountLabel.Refresh()
+                    NgCountLabel.Refresh()
+
+                End If
+
+                CntFP.mcntFPintPbar(1) = intCo
+                CntFP.cntsubFP_Disp(6)
+
+            Loop
+
+        Finally
+            objCSV.Close()
+        End Try
 
         Return blnRtn
 

@@ -763,7 +763,7 @@ Partial Public Class ProductCsvImportForm
             Call gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
             FncSQL_Read_Exec_Table = False  'Return No
         End Try
-        mdrdMate.Close()
+        If mdrdMate IsNot Nothing Then mdrdMate.Close()
 
     End Function
 
@@ -893,6 +893,7 @@ Partial Public Class ProductCsvImportForm
                 subFkey_Function()
 
             End If
+            .Dispose()
             fobjMASTER_GET = Nothing
         End With
 

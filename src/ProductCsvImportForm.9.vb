@@ -157,6 +157,7 @@ Partial Public Class ProductCsvImportForm
             mtrnOracle.Commit()
             mtrnOracle = mcnnMate.BeginTransaction
             gobjSyohn配列.mtrnOracle = mtrnOracle                                          ' トランザクションセット
+            gobjSyRitu.mtrnOracle = mtrnOracle                                             ' トランザクションセット
             gdtbSyohn.Clear()
             With gobjSyohn配列
                 .gintKAISYA = gintIni会社                                           '会社
@@ -298,6 +299,7 @@ Partial Public Class ProductCsvImportForm
             ' counts.
             Call sub画面初期化()
         Else
+            mtrnOracle.Rollback()
             MsgBox("実行中にエラーが発生しました。")
         End If
     End Sub
@@ -550,7 +552,7 @@ Partial Public Class ProductCsvImportForm
             ' On any error the SQL is logged and 0 is returned, so 0 means no value was obtained.
             Call gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
         End Try
-        mdrdMate.Close()
+        If mdrdMate IsNot Nothing Then mdrdMate.Close()
         Return Jj
     End Function
 

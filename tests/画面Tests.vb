@@ -17,6 +17,11 @@ Public Class 画面Tests
         Assert.Equal(1, gdtbBumon.Rows.Count)
         Assert.Equal(1, Fnc項目(Of ComboBox)(frm, "CboSIIRE").Items.Count)
         psb画面終了(frm)
+        '最初の表読込 (部門) の失敗は記録だけで、画面は開く
+        frm = Fnc画面開始("DROP TABLE BUMON;")
+        Assert.Equal(0, gdtbBumon.Rows.Count)
+        Assert.Equal("山田", Fncヘッダー(frm)(9))
+        psb画面終了(frm)
     End Sub
 
     <Fact>
@@ -59,10 +64,13 @@ Public Class 画面Tests
 
     <Fact>
     Public Sub F12実行_商品発注掛率と全店送信()
-        Dim frm As ProductCsvImportForm = Fnc画面開始("INSERT INTO SYOHN (KAISYA, TENPO, CD, NM) VALUES (1, 0, 4901000000011, '旧名');")
-        psb読込(frm, mstr見出し, mstr良,
+        '仕入先 1002 の商品は DB が断る
+        Dim frm As ProductCsvImportForm = Fnc画面開始("INSERT INTO SYOHN (KAISYA, TENPO, CD, NM) VALUES (1, 0, 4901000000011, '旧名');" &
+            "CREATE TRIGGER 取引停止 BEFORE INSERT ON SYOHN WHEN NEW.SIIRE = 1002 BEGIN SELECT RAISE(ABORT, '取引停止'); END;")
+        Dim strCSV() As String = {mstr見出し, mstr良,
                 "4901000000028,A-200,商品２,ｼｮｳﾋﾝ2,青,1,24,12,500,1,,250,480,460,450",
-                "4901000000035,A-300,商品３,ｼｮｳﾋﾝ3,白,1,6,6,100,1,,50,90,85,80")
+                "4901000000035,A-300,商品３,ｼｮｳﾋﾝ3,白,1,6,6,100,1,,50,90,85,80"}
+        psb読込(frm, strCSV)
         '仕入先なし、新規・変更なし
         psbキー(frm, Keys.F12)
         Assert.Equal("仕入先が設定されていません。", mlstMsg.Last)
@@ -76,6 +84,13 @@ Public Class 画面Tests
         Dim strCount As String = ""
         Fnc項目(Of CheckBox)(frm, "chkNEW").Checked = True
         Fnc項目(Of CheckBox)(frm, "chkUPDATE").Checked = True
+        '途中で失敗した実行は取り消され、読み直した次の実行は書ける
+        Fnc項目(Of TextBox)(frm, "txtSiire").Text = "1002"
+        psbキー(frm, Keys.F12)
+        Assert.Equal("実行中にエラーが発生しました。", mlstMsg.Last)
+        psbキー(frm, Keys.F3)
+        psb読込(frm, strCSV)
+        Fnc項目(Of TextBox)(frm, "txtSiire").Text = "1001"
         psb応答(Function(f)
                   If Fncメッセージ(f) <> "実行処理を終了しました。" Then Return False
                   strCount = String.Join(" ", {"lblSyori_Co", "lblTouroku_ICo", "lblTouroku_UCo", "OrderCountLabel", "lblSyRitu_CO"}.Select(Function(n) Fnc文字(frm, n)))
