@@ -256,7 +256,7 @@ Public Module ModH1280QFB_Main
 
     'CSVデータ
     Public gstrCSV_File_Name As String
-    Public gstrCSV_File_Co As Integer
+    Public gintCSV_File_Co As Integer
     Public gudtSYOHN() As SYOHN_Data
     Public gintOK_Co As Integer
     Public gintNG_Co As Integer

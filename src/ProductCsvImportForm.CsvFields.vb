@@ -10,7 +10,7 @@ Partial Public Class ProductCsvImportForm
 #Region "外部データ検索"
     'CSVデータ項目設定プロシージャー
     '**************************************************************************
-    '処  理  名:FncFncCSV_Data_Set
+    '処  理  名:FncCSV_Data_Set
     '機      能:CSVデータの項目設定プロシージャー
     '引      数:p1 - 行
     '　　　　　:p2 - XML項目数
@@ -18,7 +18,7 @@ Partial Public Class ProductCsvImportForm
     '戻  り  値:True - 成功 , False - 失敗
     '処理説明  :
     '**************************************************************************
-    Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
+    Private Function FncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
 
         Dim bln外部検索 As Boolean
         Dim intchk As Integer
@@ -27,7 +27,7 @@ Partial Public Class ProductCsvImportForm
         ' No path here sets the result to False. A bad row is flagged through mintERR and mstrErr
         ' instead. Text that CInt, CLng or CDec cannot convert (empty, non-numeric or out of
         ' range) raises an exception out of this function rather than returning False.
-        FncFncCSV_Data_Set = True
+        FncCSV_Data_Set = True
 
         '項目名退避
         strName = ""

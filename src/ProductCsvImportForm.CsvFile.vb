@@ -403,7 +403,7 @@ errRtn:
                 MsgBox("有効なデーターがありません。")
                 blnRtn = False
             Else
-                gstrCSV_File_Co = intLine
+                gintCSV_File_Co = intLine
             End If
         End If
         Return blnRtn
@@ -427,9 +427,9 @@ errRtn:
             intCo = 0
             intline = 0
             ReDim gudtSYOHN(0)
-            ' Index 0 stays unused. Data rows go to 1 through gstrCSV_File_Co, the count from
+            ' Index 0 stays unused. Data rows go to 1 through gintCSV_File_Co, the count from
             ' FncCSV_File_Cheak, so this must run after that check on the same file.
-            ReDim gudtSYOHN(gstrCSV_File_Co)
+            ReDim gudtSYOHN(gintCSV_File_Co)
 
             ' lblRead_Co must hold a plain integer; CInt throws on empty or non-numeric text.
             CntFP.mcntFPintPbar(0) = CInt(Trim(lblRead_Co.Text))
@@ -625,18 +625,18 @@ errRtn:
             If FncZero_check(strData, intZero, intNumeric) Then
                 'Ｂチェック
                 If FncByte_check(strData, intByte, intNumeric) Then
-                    Call FncFncCSV_Data_Set(intLine, intXml, strData)
+                    Call FncCSV_Data_Set(intLine, intXml, strData)
                 Else
-                    Call FncFncCSV_Data_Set(intLine, 190, "1")
-                    Call FncFncCSV_Data_Set(intLine, 191, strName & "(B)")
+                    Call FncCSV_Data_Set(intLine, 190, "1")
+                    Call FncCSV_Data_Set(intLine, 191, strName & "(B)")
                 End If
             Else
-                Call FncFncCSV_Data_Set(intLine, 190, "1")
-                Call FncFncCSV_Data_Set(intLine, 191, strName & "(Z)")
+                Call FncCSV_Data_Set(intLine, 190, "1")
+                Call FncCSV_Data_Set(intLine, 191, strName & "(Z)")
             End If
         Else
-            Call FncFncCSV_Data_Set(intLine, 190, "1")
-            Call FncFncCSV_Data_Set(intLine, 191, strName & "(N)")
+            Call FncCSV_Data_Set(intLine, 190, "1")
+            Call FncCSV_Data_Set(intLine, 191, strName & "(N)")
         End If
 
         Return blnRtn

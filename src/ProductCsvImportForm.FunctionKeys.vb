@@ -296,7 +296,7 @@ Partial Public Class ProductCsvImportForm
                     ' The file name and row count come from globals that FncCSV検索処理 fills on
                     ' success.
                     Me.txtCSV_File.Text = gstrCSV_File_Name
-                    lblRead_Co.Text = Format(gstrCSV_File_Co, "#,##0")
+                    lblRead_Co.Text = Format(gintCSV_File_Co, "#,##0")
 
                     '画面初期化
                     Fkey(1) = True      '終了チェンジ

@@ -974,14 +974,14 @@ Partial Public Class ProductCsvImportForm
 
     Private Sub Cbosiire_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CboSIIRE.SelectionChangeCommitted
 
-        Dim drowAreaMF As DataRow
+        Dim drowSiire As DataRow
 
         ' Row position equals combo position only while gdtbSiireS keeps the order it had when
         ' bound; re-sorting or filtering the table would make this pick the wrong supplier.
-        drowAreaMF = gdtbSiireS.Rows.Item(CboSIIRE.SelectedIndex)
+        drowSiire = gdtbSiireS.Rows.Item(CboSIIRE.SelectedIndex)
         ' "####0" keeps at least one digit, so 0 shows as 0 and 1008 as 1008.
-        txtSiire.Text = Format(CInt(drowAreaMF("CD")), "####0")
-        lblSiireNM.Text = CStr(drowAreaMF("NM"))
+        txtSiire.Text = Format(CInt(drowSiire("CD")), "####0")
+        lblSiireNM.Text = CStr(drowSiire("NM"))
         txtSiire.Focus()
     End Sub
 
