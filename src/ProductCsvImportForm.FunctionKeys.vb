@@ -548,7 +548,7 @@ Partial Public Class ProductCsvImportForm
             .mlngInCond2_From = 0
             .mlngInCond2_To = 0 'MaxＤigit設定
             .mintInMaster = intCol
-            .mintInKaisya = CInt(gintIni会社)
+            .mintInKaisya = gintIni会社
         End With
         ' The flag stays set while the picker is open. Only a chosen operator clears it before the
         ' lookup runs.
@@ -603,7 +603,7 @@ Partial Public Class ProductCsvImportForm
         mblnERR_On = True
         If mblnChk_Cancel = False Then
             lngwork = CLng(CntHP.mcntHP_NAME(8))
-            gobjTanto.mintKAISYA = CInt(gintIni会社)
+            gobjTanto.mintKAISYA = gintIni会社
             gobjTanto.mlngCD = lngwork
             bln検索 = gobjTanto.fncTANTO_Check
             If bln検索 = True Then

@@ -161,7 +161,7 @@ Partial Public Class ProductCsvImportForm
     Private Function FncTaxSyori(ByVal intDate As Integer, ByVal intTaxNo As Integer, ByVal intTaxKubn As Integer, ByVal intHasu As Integer, ByVal blnIN As Boolean, ByVal decSouData As Decimal) As Decimal
 
         Dim drwTAX As DataRow
-        Dim intTAXrt As Decimal
+        Dim intTAXrt As Integer
 
         Dim decSyouhizei As Decimal
         decSyouhizei = decSouData
@@ -201,7 +201,7 @@ Partial Public Class ProductCsvImportForm
                 With gobj共通TAX
                     .mdecTAXOutData = decSouData
                     .mintInType = intHasu
-                    .mintTAX = CInt(intTAXrt)
+                    .mintTAX = intTAXrt
                     .subTAXIN()
                 End With
 
@@ -211,7 +211,7 @@ Partial Public Class ProductCsvImportForm
                 With gobj共通TAX
                     .mdecTAXInData = decSouData
                     .mintInType = intHasu
-                    .mintTAX = CInt(intTAXrt)
+                    .mintTAX = intTAXrt
                     .subTAXOut()
                 End With
                 decSyouhizei = gobj共通TAX.mdecTAXOutData
