@@ -26,7 +26,7 @@ Partial Public Class ProductCsvImportForm
             End If
         End With
 
-        CntFP.cntsubFP_Disp(5)
+        CntFP.cntsubFP_Disp(MES_MODE)
 
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＣＳＶ書出し"
 
@@ -53,7 +53,7 @@ Partial Public Class ProductCsvImportForm
                             CntFP.mcntFPstrMsg = .mstrMsg_1
                         End If
                     End With
-                    CntFP.cntsubFP_Disp(5)
+                    CntFP.cntsubFP_Disp(MES_MODE)
                     ' The last-used folder is remembered only after every rejected row is written.
                     gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path
 
@@ -66,7 +66,7 @@ Partial Public Class ProductCsvImportForm
                     CntFP.mcntFPstrMsg = .mstrMsg_1
                 End If
             End With
-            CntFP.cntsubFP_Disp(5)
+            CntFP.cntsubFP_Disp(MES_MODE)
         ElseIf intStatus = 2 Then
             'フォルダーがない
             With gobjCommDB
@@ -74,7 +74,7 @@ Partial Public Class ProductCsvImportForm
                     CntFP.mcntFPstrMsg = .mstrMsg_1
                 End If
             End With
-            CntFP.cntsubFP_Disp(5)
+            CntFP.cntsubFP_Disp(MES_MODE)
         Else
             'キャンセルされました
             With gobjCommDB
@@ -82,7 +82,7 @@ Partial Public Class ProductCsvImportForm
                     CntFP.mcntFPstrMsg = .mstrMsg_1
                 End If
             End With
-            CntFP.cntsubFP_Disp(5)
+            CntFP.cntsubFP_Disp(MES_MODE)
         End If
     End Sub
 
@@ -169,9 +169,9 @@ Partial Public Class ProductCsvImportForm
         intStatus = 0
         fncCSV_Write_Item = True
 
-        CntFP.mcntFPintPbar(0) = gudtSYOHN.Length - 1
-        CntFP.mcntFPintPbar(1) = 0
-        CntFP.cntsubFP_Disp(6)
+        CntFP.mcntFPintPbar(PB_MAX) = gudtSYOHN.Length - 1
+        CntFP.mcntFPintPbar(PB_VAL) = 0
+        CntFP.cntsubFP_Disp(PB_MODE)
 
         For i = 1 To gudtSYOHN.Length - 1
             With gudtSYOHN(i)
@@ -201,16 +201,16 @@ Partial Public Class ProductCsvImportForm
                         fncCSV_Write_Item = False
                         GoTo errRtn
                     End If
-                    CntFP.mcntFPintPbar(1) = i
-                    CntFP.cntsubFP_Disp(6)
+                    CntFP.mcntFPintPbar(PB_VAL) = i
+                    CntFP.cntsubFP_Disp(PB_MODE)
                 End If
             End With
         Next
 
         ' After the loop, i - 1 is the last index, so this sets the bar to its maximum even though
         ' it only moved on rejected rows.
-        CntFP.mcntFPintPbar(1) = i - 1
-        CntFP.cntsubFP_Disp(6)
+        CntFP.mcntFPintPbar(PB_VAL) = i - 1
+        CntFP.cntsubFP_Disp(PB_MODE)
         CntFP.Refresh()
 
         Exit Function
@@ -292,7 +292,7 @@ errRtn:
                             CntFP.mcntFPstrMsg = .mstrMsg_1
                         End If
                     End With
-                    CntFP.cntsubFP_Disp(5)
+                    CntFP.cntsubFP_Disp(MES_MODE)
                     blnRet = False
 
                 Case 2
@@ -302,7 +302,7 @@ errRtn:
                             CntFP.mcntFPstrMsg = .mstrMsg_1
                         End If
                     End With
-                    CntFP.cntsubFP_Disp(5)
+                    CntFP.cntsubFP_Disp(MES_MODE)
                     blnRet = False
 
                 Case 3
@@ -432,9 +432,9 @@ errRtn:
             ReDim gudtSYOHN(gintCSV_File_Co)
 
             ' lblRead_Co must hold a plain integer; CInt throws on empty or non-numeric text.
-            CntFP.mcntFPintPbar(0) = CInt(Trim(lblRead_Co.Text))
-            CntFP.mcntFPintPbar(1) = 0
-            CntFP.cntsubFP_Disp(6)
+            CntFP.mcntFPintPbar(PB_MAX) = CInt(Trim(lblRead_Co.Text))
+            CntFP.mcntFPintPbar(PB_VAL) = 0
+            CntFP.cntsubFP_Disp(PB_MODE)
 
             Do While objCSV.Peek <> -1
 
@@ -488,8 +488,8 @@ errRtn:
 
                 End If
 
-                CntFP.mcntFPintPbar(1) = intCo
-                CntFP.cntsubFP_Disp(6)
+                CntFP.mcntFPintPbar(PB_VAL) = intCo
+                CntFP.cntsubFP_Disp(PB_MODE)
 
             Loop
 

@@ -248,7 +248,7 @@ Partial Public Class ProductCsvImportForm
                         CntFP.mcntFPstrMsg = .mstrMsg_1 ' = "<F6>エラー一覧表印刷"
                     End If
                 End With
-                CntFP.cntsubFP_Disp(5)
+                CntFP.cntsubFP_Disp(MES_MODE)
 
                 CntFP.Refresh() 'ボタンが押下されたとき、ボタンの移動が遅れるとことがあるため
                 objRpt.ShowDialog()
@@ -259,7 +259,7 @@ Partial Public Class ProductCsvImportForm
                         CntFP.mcntFPstrMsg = .mstrMsg_1 ' = "<F6>更新異動一覧表印刷終了"
                     End If
                 End With
-                CntFP.cntsubFP_Disp(5)
+                CntFP.cntsubFP_Disp(MES_MODE)
             Case 7 'ｴﾗｰＰＤＦ
                 objRpt = New mFrmRptPrint
                 With gobjCommDB
@@ -267,7 +267,7 @@ Partial Public Class ProductCsvImportForm
                         CntFP.mcntFPstrMsg = .mstrMsg_1 ' = "<F7>ＰＤＦ参照ボタン押下"
                     End If
                 End With
-                CntFP.cntsubFP_Disp(5)
+                CntFP.cntsubFP_Disp(MES_MODE)
                 ' The report opens only when subPDFFile_Out returns 0. Any other value ends the
                 ' key without showing it.
                 intRTN = subPDFFile_Out()

@@ -277,8 +277,8 @@ Partial Public Class ProductCsvImportForm
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"                   '//フィルターチェック文字
         gobjCommDB.pfcCSV_Write_Main()
         strEXTFile = gobjCommDB.mstrCSV_Write_File_Name
-        ' Each write status shows its own message in function-key panel area 5. The status is also
-        ' returned so the caller can act on it.
+        ' Each write status shows its own message in the function-key panel's message area. The
+        ' status is also returned so the caller can act on it.
         Select Case gobjCommDB.mintCSV_Write_Status
             Case 0
                 With gobjCommDB
@@ -286,27 +286,27 @@ Partial Public Class ProductCsvImportForm
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(5)
+                CntFP.cntsubFP_Disp(MES_MODE)
             Case 1
                 With gobjCommDB
                     If .FncGET_MSG(21, 21) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
-                    CntFP.cntsubFP_Disp(5)
+                    CntFP.cntsubFP_Disp(MES_MODE)
                 End With
             Case 2
                 With gobjCommDB
                     If .FncGET_MSG(22, 22) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
-                    CntFP.cntsubFP_Disp(5)
+                    CntFP.cntsubFP_Disp(MES_MODE)
                 End With
             Case Else
                 With gobjCommDB
                     If .FncGET_MSG(20, 20) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
-                    CntFP.cntsubFP_Disp(5)
+                    CntFP.cntsubFP_Disp(MES_MODE)
                 End With
         End Select
 
@@ -369,11 +369,11 @@ Partial Public Class ProductCsvImportForm
         Call subFkey_Function()
 
         CntFP.mcntFPstrMsg = ""
-        CntFP.cntsubFP_Disp(5)
-        ' Both progress values are zeroed before area 6 is redrawn.
-        CntFP.mcntFPintPbar(0) = 0
-        CntFP.mcntFPintPbar(1) = 0
-        CntFP.cntsubFP_Disp(6)
+        CntFP.cntsubFP_Disp(MES_MODE)
+        ' Both progress values are zeroed before the progress bar is redrawn.
+        CntFP.mcntFPintPbar(PB_MAX) = 0
+        CntFP.mcntFPintPbar(PB_VAL) = 0
+        CntFP.cntsubFP_Disp(PB_MODE)
     End Sub
 
 End Class
